@@ -1666,7 +1666,7 @@ Public Class MainWin
         RegFunctions.SetKey(strKey, strSaveValue)
         strKey = "WindowOrigX"
         RegFunctions.SetKey(strKey, m_intNormalOrigX)
-        strKey = "WindowOrigy"
+        strKey = "WindowOrigY"
         RegFunctions.SetKey(strKey, m_intNormalOrigY)
         strKey = "WindowHeight"
         RegFunctions.SetKey(strKey, m_intNormalHeight)

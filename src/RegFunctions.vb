@@ -23,7 +23,7 @@ Public Class RegFunctions
     ''' key value, so after an encrypted call the caller's variable holds "_" plus the original
     ''' name. This holds for every overload here.
     ''' </summary>
-    Public Shared Function GetKey(ByRef KeyName As String, ByRef Data As String, ByVal Encrypted As Boolean) As Boolean
+    Public Shared Function GetKey(ByRef KeyName As String, ByRef Data As String, Optional ByVal Encrypted As Boolean = False) As Boolean
 
         Dim blnCheck As Boolean
         Dim objRegistry As New WURegistry
@@ -42,7 +42,7 @@ Public Class RegFunctions
     ''' Integers are kept as text, so a value written by SetKey(Integer) can also be read by
     ''' GetKey(String). For example, 42 is stored as "42".
     ''' </summary>
-    Public Shared Function GetKey(ByRef KeyName As String, ByRef Data As Integer, ByVal Encrypted As Boolean) As Boolean
+    Public Shared Function GetKey(ByRef KeyName As String, ByRef Data As Integer, Optional ByVal Encrypted As Boolean = False) As Boolean
 
         Dim blnCheck As Boolean
         Dim objRegistry As New WURegistry
@@ -79,7 +79,7 @@ Public Class RegFunctions
     ''' separate "_" value. Reading a plain value as encrypted finds no "_" value and fails.
     ''' Reading an encrypted value as plain returns the raw ciphertext.
     ''' </summary>
-    Public Shared Function GetKey(ByRef KeyName As String, ByRef Data() As Byte, ByVal Encrypted As Boolean) As Boolean
+    Public Shared Function GetKey(ByRef KeyName As String, ByRef Data() As Byte, Optional ByVal Encrypted As Boolean = False) As Boolean
 
         Dim blnCheck As Boolean
         Dim objRegistry As New WURegistry
@@ -98,7 +98,7 @@ Public Class RegFunctions
     ''' Plain text is stored as a string value, and encrypted text as two binary values. Only
     ''' the plain path creates the settings key when it is missing.
     ''' </summary>
-    Public Shared Function SetKey(ByRef KeyName As String, ByRef Data As String, ByVal Encrypted As Boolean) As Boolean
+    Public Shared Function SetKey(ByRef KeyName As String, ByRef Data As String, Optional ByVal Encrypted As Boolean = False) As Boolean
 
         Dim blnCheck As Boolean
         Dim objRegistry As New WURegistry
@@ -113,7 +113,7 @@ Public Class RegFunctions
 
     End Function
 
-    Public Shared Function SetKey(ByRef KeyName As String, ByRef Data As Integer, ByVal Encrypted As Boolean) As Boolean
+    Public Shared Function SetKey(ByRef KeyName As String, ByRef Data As Integer, Optional ByVal Encrypted As Boolean = False) As Boolean
 
         Dim blnCheck As Boolean
         Dim objRegistry As New WURegistry
@@ -135,7 +135,7 @@ Public Class RegFunctions
     ''' Neither binary path creates the settings key. The write returns False until the key
     ''' exists, for example after a plain string write.
     ''' </summary>
-    Public Shared Function SetKey(ByRef KeyName As String, ByRef Data() As Byte, ByVal Encrypted As Boolean) As Boolean
+    Public Shared Function SetKey(ByRef KeyName As String, ByRef Data() As Byte, Optional ByVal Encrypted As Boolean = False) As Boolean
 
         Dim blnCheck As Boolean
         Dim objRegistry As New WURegistry

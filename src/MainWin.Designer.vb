@@ -375,6 +375,7 @@ Partial Class MainWin
         Me.MonitorHelp.SetShowHelp(Me.dgResultView, True)
         Me.dgResultView.Size = New System.Drawing.Size(642, 451)
         Me.dgResultView.TabIndex = 0
+        Me.dgResultView.TabStop = False
         Me.dgResultView.Visible = False
         '
         'SysTrayIcon

@@ -39,14 +39,14 @@ Public Class SiteAdd
         End If
 
         For Each drSite In dvSites
-            ' Names and addresses match regardless of case; an empty view skips the loop and
-            ' passes.
-            If drSite("SiteName").ToString.ToLower = txtbxSiteName.Text.ToLower Then
+            ' Names and addresses match regardless of case, trimmed as AddData stores them; an
+            ' empty view skips the loop and passes.
+            If drSite("SiteName").ToString.ToLower = Trim(txtbxSiteName.Text).ToLower Then
                 MessageBox.Show("You Are Already Monitoring This Site", "Site Name Already Exists", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                 txtbxSiteName.SelectAll()
                 txtbxSiteName.Focus()
                 Return False
-            ElseIf drSite("SiteURL").ToString.ToLower = txtbxSiteURL.Text.ToLower Then
+            ElseIf drSite("SiteURL").ToString.ToLower = Address.ToLower Then
                 MessageBox.Show("You Are Already Monitoring This Address", "Site Address Already Exists", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
                 txtbxSiteURL.SelectAll()
                 txtbxSiteURL.Focus()

@@ -30,9 +30,8 @@ Public Class TimerDialog
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ' The button's DialogResult is set in the designer, so Dialog_Closing sees OK after this
-        ' Close.
-        Me.Close()
+        ' The button's DialogResult is set in the designer; that alone closes the dialog, and
+        ' Dialog_Closing sees OK. A second Close here would end it even when Closing cancels.
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -17,36 +17,68 @@ Module UI
     ''' </summary>
     Public Function Start(ByVal ParamArray settings As String()) As MainWin
         Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\355Monitor", False)
-        DataPath = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        DataPath = Path.Combine(Path.GetTempPath(), "GarviTec.Tests", Path.GetRandomFileName())
         RegFunctions.SetKey("DataPath", DataPath)
         For i As Integer = 0 To settings.Length - 1 Step 2
             RegFunctions.SetKey(settings(i), settings(i + 1))
         Next
+        Return Restart()
+    End Function
+
+    ''' <summary>Shows a new MainWin on the settings and data that are there now.</summary>
+    Public Function Restart() As MainWin
         Dim win As New MainWin
         win.Show()
         Application.DoEvents()
         Return win
     End Function
 
+    Public Sub AddSite(ByVal win As MainWin, ByVal name As String, ByVal url As String)
+        Dim row As DataRow = win.dsWUData.Tables("Website").NewRow()
+        row("SiteName") = name
+        row("SiteURL") = url
+        win.dsWUData.Tables("Website").Rows.Add(row)
+    End Sub
+
+    ''' <summary>Monitor > Start, then waits until the pass has given count results and pauses.</summary>
+    Public Function RunPass(ByVal win As MainWin, ByVal count As Integer) As DataTable
+        Dim results As DataTable = win.dsWUData.Tables("Results")
+        win.mnuMonitorStart.PerformClick()
+        WaitFor(Function() results.Rows.Count >= count)
+        win.mnuMonitorPause.PerformClick()
+        Return results
+    End Function
+
     ''' <summary>
     ''' Runs body; meanwhile each step acts on the next new form that comes to the top (a
-    ''' dialog, or a message box over it). Fails unless every step ran.
+    ''' dialog, or a message box over it). Fails unless every step ran. Each step runs after the
+    ''' tick, so that a message box it opens gets ticks of its own; a step that fails cancels its form.
     ''' </summary>
     Public Sub Answer(ByVal body As Action, ByVal ParamArray steps As Action(Of Form)())
         Dim done As Integer = 0
         Dim last As Form = Nothing
+        Dim failure As Exception = Nothing
         Dim tick As New Timer With {.Interval = 150}
         AddHandler tick.Tick, Sub()
                                   Dim top As Form = Application.OpenForms(Application.OpenForms.Count - 1)
                                   If done < steps.Length AndAlso top IsNot last AndAlso Not TypeOf top Is MainWin Then
                                       last = top
                                       done += 1
-                                      steps(done - 1)(top)
+                                      Dim stepNow As Action(Of Form) = steps(done - 1)
+                                      top.BeginInvoke(Sub()
+                                                          Try
+                                                              stepNow(top)
+                                                          Catch ex As Exception
+                                                              failure = If(failure, ex)
+                                                              top.DialogResult = DialogResult.Cancel
+                                                          End Try
+                                                      End Sub)
                                   End If
                               End Sub
         tick.Start()
         body()
         tick.Dispose()
+        If failure IsNot Nothing Then Throw New Exception("Step failed", failure)
         Assert.Equal(steps.Length, done)
     End Sub
 
@@ -57,6 +89,11 @@ Module UI
                    Press(f, button)
                End Sub
     End Function
+
+    ''' <summary>Clicks a control that has no PerformClick, such as a check box.</summary>
+    Public Sub Click(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
 
     Public Sub Press(ByVal f As Form, ByVal text As String)
         For Each c As Control In f.Controls

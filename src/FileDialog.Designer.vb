@@ -115,7 +115,6 @@ Partial Class FileDialog
 		'
 		'btnOK
 		'
-		Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
 		Me.btnOK.Location = New System.Drawing.Point(192, 24)
 		Me.btnOK.Name = "btnOK"
 		Me.btnOK.TabIndex = 3

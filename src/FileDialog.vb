@@ -143,11 +143,12 @@ Partial Public Class FileDialog
 	''' <param name="e">Contains Event Information</param>
 	''' <remarks>DialogResult will be checked, and appropriate action will be taken.</remarks>
 	Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-		' These are copied into the properties here, because Closing validates the properties,
-		' not the controls. btnOK's DialogResult is OK, which closes the dialog and always runs
-		' that check; a Close here would end it even when Closing cancels.
+		' These are copied into the properties before the dialog result closes the dialog,
+		' because Closing validates the properties, not the controls. The result is OK, so
+		' closing this way always runs that check.
 		IsErrFileEnabled = chkbxErrLogEnabled.Checked
 		ErrLogFileName = txtbxErrLogFileName.Text
+		Me.DialogResult = DialogResult.OK
 	End Sub
 
 	''' <summary>

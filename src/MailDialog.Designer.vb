@@ -182,7 +182,6 @@ Partial Class MailDialog
     '
     'btnOK
     '
-    Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
     Me.HelpProvider1.SetHelpKeyword(Me.btnOK, "Mail")
     Me.HelpProvider1.SetHelpNavigator(Me.btnOK, System.Windows.Forms.HelpNavigator.KeywordIndex)
     Me.HelpProvider1.SetHelpString(Me.btnOK, "Click to save changes and close this window.")

@@ -177,10 +177,9 @@ Public Class MailDialog
   End Sub
 
   ''' <summary>
-  ''' The fields must be written here. btnOK's DialogResult then closes the dialog and raises
-  ''' Closing, where ValidateEntries reads these values through the properties. If validation
-  ''' fails the close is cancelled, but the fields already hold the new entries. A Close here would
-  ''' end the dialog even when Closing cancels.
+  ''' The fields must be written before the dialog result closes the dialog. Closing then runs
+  ''' ValidateEntries, which reads these values through the properties. If validation fails the
+  ''' close is cancelled, but the fields already hold the new entries.
   ''' </summary>
   Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
     m_bIsErrMailEnabled = chkbxErrEmailEnabled.Checked
@@ -195,6 +194,8 @@ Public Class MailDialog
     m_strPassword = txtbxAuthPwd.Text
     m_strPopServer = txtbxAuthPopServer.Text
     m_strPopPort = txtbxPopPort.Text
+
+    Me.DialogResult = DialogResult.OK
   End Sub
 
   Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click

@@ -1611,7 +1611,9 @@ Public Class MainWin
                     "   </tr>" & vbCrLf & "</table>" & vbCrLf
         End With
         If Not newMailer.SendEMail(strMailReturn) Then
-            'Inform the user that there was a problem sending the mail message
+            'Inform the user that there was a problem sending the mail message. Closing the
+            'dialog disposes it, so a new one takes its place.
+            If dlgMailError.IsDisposed Then dlgMailError = New ErrorDialog
             If Not dlgMailError.Visible Then
                 dlgMailError.Message = "An error was detected while sending the Email Alert:" & vbCrLf & _
                     strMailReturn

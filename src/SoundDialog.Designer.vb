@@ -101,7 +101,6 @@ Partial Public Class SoundDialog
 		'
 		'btnOK
 		'
-		Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
 		Me.HelpProvider1.SetHelpString(Me.btnOK, "Click to save your changes and close this window.")
 		Me.btnOK.Location = New System.Drawing.Point(192, 24)
 		Me.btnOK.Name = "btnOK"

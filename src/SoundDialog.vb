@@ -79,11 +79,11 @@ Partial Public Class SoundDialog
 	End Sub
 
 	Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-		' The properties must be set here because the Closing check reads them, not the
-		' controls. The button's DialogResult closes the dialog; a Close here would end it even
-		' when Closing cancels.
+		' The properties must be set before the dialog result closes the dialog, because the
+		' Closing check reads them, not the controls.
 		IsSoundEnabled = chkbxSndEnabled.Checked
 		SoundFileName = txtbxSoundFileName.Text
+		Me.DialogResult = DialogResult.OK
 	End Sub
 
 	Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -161,6 +161,43 @@ Public Class MainWinTests
     End Sub
 
     <Fact>
+    Public Sub SaveResultsWritesTheChosenFormatOrTheTypedExtension()
+        Dim win As MainWin = Start()
+        Dim results As DataTable = win.dsWUData.Tables("Results")
+        results.Rows.Add("Old", #1/2/2020#, "404", "Not Found", "http://old.example/")
+        results.Rows.Add("New", #1/3/2020#, "200", "OK", "http://new.example/")
+        Dim name As String = Path.Combine(DataPath, "saved")
+        Answer(Sub() win.mnuFileSaveAs.PerformClick(), SaveAs(name, 3))
+        Dim lines As String() = File.ReadAllLines(name & ".txt")
+        Assert.Equal(3, lines.Length)
+        Assert.StartsWith("New" & vbTab & "http://new.example/" & vbTab, lines(1))
+        Answer(Sub() win.mnuFileSaveAs.PerformClick(), SaveAs(name & ".XML", 1))
+        Dim copy As New DataSet
+        copy.ReadXml(name & ".xml")
+        Assert.Equal("Old", copy.Tables(0).Rows(1)("SiteName"))
+        Assert.False(File.Exists(name & ".csv"))
+        win.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AutoSaveRewritesItsFileAfterEachPassUntilTurnedOff()
+        Dim site As New WebSite
+        Dim win As MainWin = Start("Interval", "300")
+        AddSite(win, "Up", site.Url & "ok")
+        Dim name As String = Path.Combine(DataPath, "auto")
+        Answer(Sub() win.mnuFileAutoSave.PerformClick(), SaveAs(name & ".htm", 1))
+        Assert.True(win.mnuFileAutoSave.Checked)
+        RunPass(win, 1)
+        Assert.Contains("<td>Up</TD>", File.ReadAllText(name & ".htm"))
+        win.mnuFileAutoSave.PerformClick()
+        Assert.False(win.mnuFileAutoSave.Checked)
+        File.Delete(name & ".htm")
+        RunPass(win, 2)
+        Assert.False(File.Exists(name & ".htm"))
+        win.Close()
+    End Sub
+
+    <Fact>
     Public Sub TheStatusBarCountsDownToTheNextPass()
         Dim win As MainWin = Start("Interval", "3725000")
         win.mnuMonitorStart.PerformClick()

@@ -61,7 +61,7 @@ Module UI
         Dim tick As New Timer With {.Interval = 150}
         AddHandler tick.Tick, Sub()
                                   Dim top As Form = Application.OpenForms(Application.OpenForms.Count - 1)
-                                  If done < steps.Length AndAlso top IsNot last AndAlso Not TypeOf top Is MainWin Then
+                                  If done < steps.Length AndAlso top IsNot last AndAlso Not TypeOf top Is MainWin AndAlso Not TypeOf top Is TestingDialog Then
                                       last = top
                                       done += 1
                                       Dim stepNow As Action(Of Form) = steps(done - 1)
@@ -81,6 +81,16 @@ Module UI
         If failure IsNot Nothing Then Throw New Exception("Step failed", failure)
         Assert.Equal(steps.Length, done)
     End Sub
+
+    ''' <summary>A step that types a name into a save dialog, picks a file type and saves.</summary>
+    Public Function SaveAs(ByVal name As String, ByVal filterIndex As Integer) As Action(Of Form)
+        Return Sub(f)
+                   Dim boxes As List(Of ComboBox) = f.Controls.OfType(Of ComboBox).ToList()
+                   boxes(0).SelectedIndex = filterIndex - 1
+                   boxes(1).Text = name
+                   Press(f, "Save")
+               End Sub
+    End Function
 
     ''' <summary>A step that checks a message box's caption and presses its button.</summary>
     Public Function Box(ByVal caption As String, Optional ByVal button As String = "OK") As Action(Of Form)

@@ -148,7 +148,7 @@ Partial Public Class RegistrationDialog
         Me.lblProdID.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblProdID.Location = New System.Drawing.Point(32, 128)
         Me.lblProdID.Name = "lblProdID"
-        Me.lblProdID.Size = New System.Drawing.Size(280, 16)
+        Me.lblProdID.Size = New System.Drawing.Size(280, 20)
         Me.lblProdID.TabIndex = 10
         Me.lblProdID.Text = "Product ID"
         '

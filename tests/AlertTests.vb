@@ -138,7 +138,7 @@ Public Class AlertTests
                    Assert.Equal("Northwind Software", about.lblCompany.Text)
                    Assert.Contains("Northwind Software", about.lblCopyright.Text)
                    Assert.NotEqual("Assembly Description", about.lblDescription.Text)
-                   Assert.StartsWith("Version: 1.0", about.lblVersion.Text)
+                   Assert.Equal("Version: 1.0.0", about.lblVersion.Text)
                    about.btnOK.PerformClick()
                End Sub)
         Answer(Sub() win.mnuHelpSupport.PerformClick(),

@@ -1128,8 +1128,9 @@ Public Class MainWin
             m_intNormalHeight = Me.Height
         End If
         ' Minimizing hides the form. Because ShowInTaskbar is False, the tray icon is then the
-        ' only way back, through ShowMainWin.
-        If Me.WindowState = FormWindowState.Minimized Then
+        ' only way back, through ShowMainWin. A hidden form is not hidden again: showing it raises
+        ' Resize while it still reads as minimized.
+        If Me.WindowState = FormWindowState.Minimized And Not m_bWasHidden Then
             m_bWasHidden = True
             Me.Visible = False
         End If

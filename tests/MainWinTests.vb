@@ -20,6 +20,9 @@ Public Class MainWinTests
         win.mnuViewResults.PerformClick()
         win.mnuMonitorStart.PerformClick()
         win.dgSiteView.TableStyles(0).GridColumnStyles(0).Width = 123
+        CType(win.dgSiteView.DataSource, DataView).Sort = "SiteURL DESC"
+        CType(win.dgResultView.DataSource, DataView).Sort = "Status"
+        Answer(Sub() win.mnuFileAutoSave.PerformClick(), SaveAs(Path.Combine(DataPath, "auto"), 1))
         win.Bounds = New Rectangle(40, 50, 600, 400)
         win.SysTrayIcon.ContextMenu.MenuItems(2).PerformClick()
 
@@ -27,6 +30,9 @@ Public Class MainWinTests
         Assert.Equal("Local", win.dsWUData.Tables("Website").Rows(0)("SiteName"))
         Assert.True(win.dgResultView.Visible)
         Assert.True(win.mnuMonitorStart.Checked)
+        Assert.True(win.mnuFileAutoSave.Checked)
+        Assert.Equal("SiteURL DESC", CType(win.dgSiteView.DataSource, DataView).Sort)
+        Assert.Equal("Status", CType(win.dgResultView.DataSource, DataView).Sort)
         Assert.Equal(123, win.dgSiteView.TableStyles(0).GridColumnStyles(0).Width)
         Assert.Equal(New Size(600, 400), win.Size)
         Dim y As Integer
@@ -206,15 +212,19 @@ Public Class MainWinTests
     End Sub
 
     <Fact>
-    Public Sub MinimizingHidesTheWindow()
+    Public Sub MinimizingHidesTheWindowAndTheTrayMenuBringsItBack()
         Dim win As MainWin = Start()
         ' Only a window manager minimizes a window.
         Dim manager As Process = Process.Start("openbox")
         Try
             Threading.Thread.Sleep(1000)
+            win.Size = New Size(500, 300)
             win.WindowState = FormWindowState.Minimized
             WaitFor(Function() Not win.Visible)
             Assert.False(win.ShowInTaskbar)
+            win.SysTrayIcon.ContextMenu.MenuItems(0).PerformClick()
+            WaitFor(Function() win.Visible AndAlso win.WindowState = FormWindowState.Normal)
+            Assert.Equal(New Size(500, 300), win.Size)
         Finally
             manager.Kill()
         End Try

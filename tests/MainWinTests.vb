@@ -214,11 +214,11 @@ Public Class MainWinTests
     <Fact>
     Public Sub MinimizingHidesTheWindowAndTheTrayMenuBringsItBack()
         Dim win As MainWin = Start()
+        win.Size = New Size(500, 300)
         ' Only a window manager minimizes a window.
         Dim manager As Process = Process.Start("openbox")
         Try
             Threading.Thread.Sleep(1000)
-            win.Size = New Size(500, 300)
             win.WindowState = FormWindowState.Minimized
             WaitFor(Function() Not win.Visible)
             Assert.False(win.ShowInTaskbar)

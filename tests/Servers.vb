@@ -13,22 +13,26 @@ Public Class WebSite
     Public Sub New()
         Listener.Prefixes.Add(Url)
         Listener.Start()
-        Dim serve As New Thread(Sub()
-                                    Try
-                                        While True
-                                            Dim c As HttpListenerContext = Listener.GetContext()
-                                            Select Case c.Request.Url.AbsolutePath
-                                                Case "/ok" : c.Response.StatusCode = 200
-                                                Case "/moved" : c.Response.StatusCode = 301 : c.Response.RedirectLocation = Url & "ok"
-                                                Case Else : c.Response.StatusCode = 404
-                                            End Select
-                                            c.Response.Close()
-                                        End While
-                                    Catch
-                                    End Try
-                                End Sub)
-        serve.IsBackground = True
-        serve.Start()
+        Serve(Sub()
+                  Dim c As HttpListenerContext = Listener.GetContext()
+                  Select Case c.Request.Url.AbsolutePath
+                      Case "/ok" : c.Response.StatusCode = 200
+                      Case "/moved" : c.Response.StatusCode = 301 : c.Response.RedirectLocation = Url & "ok"
+                      Case Else : c.Response.StatusCode = 404
+                  End Select
+                  c.Response.Close()
+              End Sub)
+    End Sub
+
+    ''' <summary>Repeats answer on a background thread for the rest of the test run.</summary>
+    Public Shared Sub Serve(ByVal answer As Action)
+        Dim server As New Thread(Sub()
+                                     While True
+                                         answer()
+                                     End While
+                                 End Sub)
+        server.IsBackground = True
+        server.Start()
     End Sub
 
     Public Shared Function FreePort() As Integer
@@ -51,16 +55,7 @@ Public Class MailServer
 
     Public Sub New(Optional ByVal pop As Boolean = False)
         Listener.Start()
-        Dim serve As New Thread(Sub()
-                                    Try
-                                        While True
-                                            Converse(Listener.AcceptTcpClient(), pop)
-                                        End While
-                                    Catch
-                                    End Try
-                                End Sub)
-        serve.IsBackground = True
-        serve.Start()
+        WebSite.Serve(Sub() Converse(Listener.AcceptTcpClient(), pop))
     End Sub
 
     Public ReadOnly Property Port() As Integer

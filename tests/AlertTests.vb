@@ -102,6 +102,14 @@ Public Class AlertTests
         Assert.Equal("ops", user)
         Assert.NotEqual("ops", Setting("MailUser"))
         win.mnuFileExit.PerformClick()
+        win = Restart()
+        Answer(Sub() win.mnuNotifyEmail.PerformClick(),
+               Sub(f)
+                   Assert.Equal("ops", CType(f, MailDialog).txtbxAuthUser.Text)
+                   Assert.Equal("secret", CType(f, MailDialog).txtbxAuthPwd.Text)
+                   Press(f, "Cancel")
+               End Sub)
+        win.Close()
     End Sub
 
     <Fact>

@@ -113,6 +113,7 @@ Public Class MainWinTests
     <Fact>
     Public Sub TimerTakesOneToFourteenFortyMinutesAndSavesTheInterval()
         Dim win As MainWin = Start()
+        win.mnuMonitorStart.PerformClick()
         Dim enter As Func(Of String, Action(Of Form)) =
             Function(text) Sub(f)
                                CType(f, TimerDialog).txtbxInterval.Text = text
@@ -129,6 +130,7 @@ Public Class MainWinTests
         RegFunctions.GetKey("Interval", saved)
         Assert.Equal("120000", saved)
         Assert.Equal(120000.0, win.IntervalTimer.Interval)
+        WaitFor(Function() win.WUStatusBar.Text.StartsWith("Monitoring Sites (Next Check 00:01:5"))
         win.Close()
     End Sub
 

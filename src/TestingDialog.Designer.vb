@@ -5,7 +5,6 @@ Partial Class TestingDialog
 
     Friend WithEvents lblTesting As System.Windows.Forms.Label
 
-
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.

@@ -7,7 +7,6 @@ Partial Class support
     Friend WithEvents lnkSupport As System.Windows.Forms.LinkLabel
     Friend WithEvents btnOK As System.Windows.Forms.Button
 
-
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.

@@ -29,17 +29,13 @@ Public Class TimerDialog
         txtbxInterval.Text = intInterval.ToString
     End Sub
 
-    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ' The button's DialogResult is set in the designer; that alone closes the dialog, and
-        ' Dialog_Closing sees OK. A second Close here would end it even when Closing cancels.
-    End Sub
-
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
 
     Private Sub Dialog_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' Only OK is validated and stored; Cancel leaves Interval unchanged.
+        ' Only OK is validated and stored; Cancel leaves Interval unchanged. btnOK's DialogResult,
+        ' set in the designer, closes the dialog by itself, so a cancelled close keeps it open.
         If Me.DialogResult = Windows.Forms.DialogResult.OK Then
             If ValidateEntries() = False Then   'Mandatory Entries Are Not Valid
                 ' Cancelling the close keeps the dialog open.

@@ -90,7 +90,7 @@ Public Class MainWinTests
     End Sub
 
     <Fact>
-    Public Sub ClearResultsAsksFirstAndClearLastErrorResetsTheSitesAndIcon()
+    Public Sub ClearResultsAsksFirstAndClearLastErrorResetsTheSites()
         Dim site As New WebSite
         Dim win As MainWin = Start("Interval", "300")
         AddSite(win, "Missing", site.Url & "missing")

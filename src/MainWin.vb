@@ -72,7 +72,13 @@ Public Class MainWin
 #Region "Menu & Sys Tray Events"
 
     Private Sub mnuCommonResp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCommonResp.Click
-        Help.ShowHelp(Me, "355Mon.chm", HelpNavigator.KeywordIndex, "Response Codes")
+        ' Mono's ShowHelp with a HelpNavigator does nothing, so there the help file is opened
+        ' plainly; its index holds "Response Codes".
+        If Type.GetType("Mono.Runtime") Is Nothing Then
+            Help.ShowHelp(Me, "355Mon.chm", HelpNavigator.KeywordIndex, "Response Codes")
+        Else
+            Help.ShowHelp(Me, "355Mon.chm")
+        End If
     End Sub
 
     Private Sub mnuEditAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuEditAdd.Click

@@ -170,4 +170,24 @@ Public Class AlertTests
         win.Close()
     End Sub
 
+    <Fact>
+    Public Sub HelpContentsAndCommonResponseCodesOpenTheCompiledHelpFile()
+        ' Run from the output folder, as the README starts the program; the viewer records the
+        ' name it is given and the first bytes of that file.
+        Environment.CurrentDirectory = Path.GetDirectoryName(New Uri(GetType(AlertTests).Assembly.CodeBase).LocalPath)
+        Dim win As MainWin = Start()
+        Dim viewer As String = Path.Combine(DataPath, "viewer.sh")
+        Dim opened As String = Path.Combine(DataPath, "opened")
+        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$1 $(head -c 4 ""$1"")"" >> '" & opened & "'" & vbLf)
+        Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        win.mnuHelpContents.PerformClick()
+        WaitFor(Function() File.Exists(opened))
+        win.mnuViewResults.PerformClick()
+        win.mnuCommonResp.PerformClick()
+        WaitFor(Function() File.ReadAllLines(opened).Length = 2)
+        Assert.Equal({"355Mon.chm ITSF", "355Mon.chm ITSF"}, File.ReadAllLines(opened))
+        win.Close()
+    End Sub
+
 End Class

@@ -217,10 +217,12 @@ Public Class MainWinTests
     Public Sub MinimizingHidesTheWindowAndTheTrayMenuBringsItBack()
         Dim win As MainWin = Start()
         win.Size = New Size(500, 300)
-        ' Only a window manager minimizes a window.
-        Dim manager As Process = Process.Start("openbox")
+        Application.DoEvents()
+        ' Only a window manager minimizes a window; openbox runs the startup command once it is up.
+        Dim ready As String = Path.Combine(DataPath, "wm-ready")
+        Dim manager As Process = Process.Start("openbox", "--startup ""touch " & ready & """")
         Try
-            Threading.Thread.Sleep(1000)
+            WaitFor(Function() File.Exists(ready))
             win.WindowState = FormWindowState.Minimized
             WaitFor(Function() Not win.Visible)
             Assert.False(win.ShowInTaskbar)

@@ -26,6 +26,7 @@ Public Class ErrorDialog
 	''' changes are not displayed.
 	''' </summary>
 	Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+		MyBase.OnLoad(e)
 		lblMessage.Text = Me.Message
 	End Sub
 

@@ -69,10 +69,13 @@ Partial Public Class FileDialog
 	''' <param name="e">Contains Event Information</param>
 	''' <remarks>Populates the variable entries</remarks>
 	Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+		MyBase.OnLoad(e)
 		chkbxErrLogEnabled.Checked = m_bIsErrLogEnabled
-		' This reads the field rather than ErrLogExt, so a value that was never set (0) takes the
-		' .txt branch.
-		If m_intErrLogExt = 1 Then
+		' ErrLogExt maps a value that was never set to 1, so .csv is the default. An empty name
+		' stays empty, so that validation asks for one when logging is enabled.
+		If ErrLogFileName = "" Then
+			txtbxErrLogFileName.Text = ""
+		ElseIf ErrLogExt = 1 Then
 			txtbxErrLogFileName.Text = m_strErrLogFileName & ".csv"
 		Else
 			txtbxErrLogFileName.Text = m_strErrLogFileName & ".txt"
@@ -134,6 +137,7 @@ Partial Public Class FileDialog
 			' ErrLogExt as they were.
 			Exit While
 		End While
+		dlgSaveFile.Dispose()
 	End Sub
 
 	''' <summary>

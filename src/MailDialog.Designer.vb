@@ -194,6 +194,7 @@ Partial Class MailDialog
     'btnCancel
     '
     Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+    Me.btnCancel.CausesValidation = False
     Me.HelpProvider1.SetHelpKeyword(Me.btnCancel, "Mail")
     Me.HelpProvider1.SetHelpNavigator(Me.btnCancel, System.Windows.Forms.HelpNavigator.KeywordIndex)
     Me.HelpProvider1.SetHelpString(Me.btnCancel, "Click to close this window without saving changes.")

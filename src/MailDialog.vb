@@ -227,8 +227,10 @@ Public Class MailDialog
     newMailAlert.Server = Trim(txtbxMailServer.Text)
     newMailAlert.MailFrom = Trim(txtbxMailFrom.Text)
     newMailAlert.SendTo = Trim(txtbxSendTo.Text)
-    newMailAlert.Port = CType(txtbxPort.Text, Integer)
-    newMailAlert.TimeOut = CType(txtbxTimeout.Text, Double)
+    ' Val reads text that is no number as 0, which the test then reports as a missing port or
+    ' a network timeout.
+    newMailAlert.Port = Val(txtbxPort.Text)
+    newMailAlert.TimeOut = Val(txtbxTimeout.Text)
 
     newMailAlert.AuthenticationType = selAuthType.SelectedIndex
     newMailAlert.Username = Trim(txtbxAuthUser.Text)
@@ -255,8 +257,8 @@ Public Class MailDialog
                                "</p>" & vbCrLf & "<p>The test was conducted at " & _
                                FormatDateTime(Now, DateFormat.GeneralDate) & "</p>" & vbCrLf & _
                                "<p>Please remember to visit " & vbCrLf & _
-                               "<a href=3D""http://www.orbis-software.example"" = " & vbCrLf & _
-                               "name=3D""Orbis Software Home Page"">Orbis Software</a> " & vbCrLf & _
+                               "<a href=""http://www.orbis-software.example""" & vbCrLf & _
+                               "name=""Orbis Software Home Page"">Orbis Software</a> " & vbCrLf & _
                                "on the web for news and updates. </p>" & vbCrLf
 
     ' On failure, strError receives the text shown in the error box.
@@ -292,6 +294,7 @@ Public Class MailDialog
   ''' An empty port, timeout or POP port falls back to 25, 60 or 110.
   ''' </summary>
   Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+    MyBase.OnLoad(e)
     chkbxErrEmailEnabled.Checked = m_bIsErrMailEnabled
     txtbxMailServer.Text = m_strMailServer
     txtbxMailFrom.Text = m_strMailFrom
@@ -403,6 +406,7 @@ Public Class MailDialog
       MessageBox.Show("The port must me a number. (default=25)", _
         "Input Error:", MessageBoxButtons.OK, MessageBoxIcon.Error)
       txtbxPort.Focus()
+      e.Cancel = True
     End Try
   End Sub
 
@@ -413,6 +417,7 @@ Public Class MailDialog
       MessageBox.Show("The timeout must me a number. (default=60)", _
         "Input Error:", MessageBoxButtons.OK, MessageBoxIcon.Error)
       txtbxTimeout.Focus()
+      e.Cancel = True
     End Try
   End Sub
 
@@ -423,6 +428,7 @@ Public Class MailDialog
       MessageBox.Show("The POP Port must me a number. (default=110)", _
         "Input Error:", MessageBoxButtons.OK, MessageBoxIcon.Error)
       txtbxPopPort.Focus()
+      e.Cancel = True
     End Try
   End Sub
 End Class

@@ -120,8 +120,10 @@ Public Class MainWin
         If HasResults = DialogResult.Yes Then
             dsWUData.Tables(1).Clear()
             ' Clear empties the shared table, but the grid was bound to the old view. A new view
-            ' is created and the grid is rebound to it.
+            ' with the old view's sort is created and the grid is rebound to it.
+            Dim strResultSort As String = dvResults.Sort
             dvResults = dsWUData.DefaultViewManager.CreateDataView(dsWUData.Tables(1))
+            dvResults.Sort = strResultSort
             BindResultsGrid()
         End If
         dgResultView.Invalidate()
@@ -1228,6 +1230,7 @@ Public Class MainWin
                     If Not myWebExcp.Response Is Nothing Then
                         myWebResponse = CType(myWebExcp.Response, HttpWebResponse)
                         Results2.Item("Status") = CInt(myWebResponse.StatusCode)
+                        myWebResponse.Close()
                     Else
                         Results2.Item("Status") = myWebExcp.Status
                     End If
@@ -1591,30 +1594,29 @@ Public Class MainWin
             .CC = " "
             .BCC = " "
             ' Timeout, port and POP port are stored as strings and converted here. An empty or
-            ' non-numeric value makes the conversion throw before any mail is sent.
+            ' non-numeric timeout or port makes the conversion throw before any mail is sent; an
+            ' empty POP port, as in the mail dialog's test, leaves the mailer's default.
             .TimeOut = CDbl(m_strMailTimeout)
             .Port = CInt(m_strMailPort)
             .AuthenticationType = CShort(m_intMailAuthorizationType)
             .Username = m_strMailUserName
             .Password = m_strMailPassword
             .POPServer = m_strMailPOPServer
-            .POPPort = CInt(m_strMailPOPPort)
+            If m_strMailPOPPort <> "" Then .POPPort = CInt(m_strMailPOPPort)
             .MessageSubject = "Website error - '" & strAddress & "'."
             .MessageText = "Website error on " & strAddress & "." & vbCrLf & vbCrLf & _
                     "The following error was returned:" & vbCrLf & strErrMessage & vbCrLf & vbCrLf & _
                     "The error occurred: " & FormatDateTime(Now)
-            ' "=3D" is the quoted-printable form of "=", so this HTML text is already written in
-            ' that encoding.
             .MessageHTML = "<h3>An error occurred with web address """ & strAddress & """.</h3>" & vbCrLf & _
-                    "<table align=3D""left"" border=3D""0"" cellpadding=3D""5"" = " & vbCrLf & _
-                    "cellspacing=3D""0"">" & vbCrLf & _
-                    "   <tr>" & vbCrLf & "       <td align=3D""right"">The following error was returned:" & vbCrLf & _
+                    "<table align=""left"" border=""0"" cellpadding=""5""" & vbCrLf & _
+                    "cellspacing=""0"">" & vbCrLf & _
+                    "   <tr>" & vbCrLf & "       <td align=""right"">The following error was returned:" & vbCrLf & _
                     "       </td>" & vbCrLf & _
-                    "       <td align=3D""left"">" & vbCrLf & strErrMessage & vbCrLf & _
+                    "       <td align=""left"">" & vbCrLf & strErrMessage & vbCrLf & _
                     "       </td>" & vbCrLf & _
                     "   </tr>" & vbCrLf & _
-                    "   <tr>" & vbCrLf & "       <td align=3D""right"">The error occurred:</td>" & vbCrLf & _
-                    "       <td align=3D""left"">" & FormatDateTime(Now) & "</td>" & vbCrLf & _
+                    "   <tr>" & vbCrLf & "       <td align=""right"">The error occurred:</td>" & vbCrLf & _
+                    "       <td align=""left"">" & FormatDateTime(Now) & "</td>" & vbCrLf & _
                     "   </tr>" & vbCrLf & "</table>" & vbCrLf
         End With
         If Not newMailer.SendEMail(strMailReturn) Then

@@ -464,6 +464,7 @@ Public Class NORBEDOR_SendMail
             If Debugger.IsAttached Then
                 strRtnMessage = strRtnMessage & ControlChars.NewLine & objException.Message & ControlChars.NewLine & objException.StackTrace
             End If
+            TCPCloseConnection()
             Return False
         End Try
 
@@ -513,23 +514,24 @@ Public Class NORBEDOR_SendMail
 
         Dim strToken() As String
         Dim strAddress As String
-        ' SendTo is comma-separated. An entry whose last character is ">" is cut to the text
-        ' between "<" and ">", so only the address goes into RCPT TO. Any reply other than 250
-        ' aborts the whole message.
-        strToken = Split(strSendTo, ",", -1, CompareMethod.Text)
+        ' SendTo, CC and BCC are comma-separated, and each address in them gets a RCPT TO; empty
+        ' entries are skipped. An entry whose last character is ">" is cut to the text between
+        ' "<" and ">", so only the address goes into RCPT TO. Any reply other than 250 aborts the
+        ' whole message.
+        strToken = Split(strSendTo & "," & strCC & "," & strBCC, ",", -1, CompareMethod.Text)
         For Each strAddress In strToken
             strAddress = Trim(strAddress)
             If (strAddress <> "") Then
                 If ((strAddress.IndexOf(">") = (strAddress.Length - 1)) And strAddress.IndexOf("<") < strAddress.Length) Then
                     strAddress = strAddress.Substring(strAddress.IndexOf("<") + 1, strAddress.IndexOf(">") - strAddress.IndexOf("<") - 1)
                 End If
-            End If
-            SendASCII("RCPT TO: " & strAddress & ControlChars.NewLine, strRtnMessage)
-            ReceiveData(strRtnMessage, strData)
+                SendASCII("RCPT TO: " & strAddress & ControlChars.NewLine, strRtnMessage)
+                ReceiveData(strRtnMessage, strData)
 
-            If Not (strData = "250") Then
-                TCPCloseConnection()
-                Return False
+                If Not (strData = "250") Then
+                    TCPCloseConnection()
+                    Return False
+                End If
             End If
         Next
         Return True
@@ -561,6 +563,8 @@ Public Class NORBEDOR_SendMail
                 SendASCII("To: " & strAddress & ControlChars.NewLine, strRtnMessage)
             End If
         Next
+        ' CC is shown as it was written; BCC gets no header.
+        If Trim(strCC) <> "" Then SendASCII("Cc: " & Trim(strCC) & ControlChars.NewLine, strRtnMessage)
 
         SendASCII("Subject: " & strMessageSubject & ControlChars.NewLine, strRtnMessage)
 
@@ -568,8 +572,8 @@ Public Class NORBEDOR_SendMail
 
         'Fri, 06 Oct 2006 14:07:04 -0400
 
-        strMessageHeader = strMessageHeader & Format(Now, "ddd, dd MMM yyyy ")
-        strMessageHeader = strMessageHeader & Format(Now, "HH:mm:ss")
+        strMessageHeader = strMessageHeader & Now.ToString("ddd, dd MMM yyyy ", Globalization.CultureInfo.InvariantCulture)
+        strMessageHeader = strMessageHeader & Now.ToString("HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
 
         Dim objTimeZone As TimeZone = TimeZone.CurrentTimeZone
 
@@ -594,12 +598,14 @@ Public Class NORBEDOR_SendMail
         ' boundary, which must match the one declared in Content-Type.
         SendASCII(ControlChars.NewLine, strRtnMessage)
 
+        ' Both bodies go quoted-printable, and a dot that starts a line is doubled, so that no line
+        ' of them ends DATA.
         'Text Body
         If Not strMessageText = "" Then
             SendASCII("--49F7F7643D210E98AEB" & ControlChars.NewLine, strRtnMessage)
-            SendASCII("Content-Type: text/plain; charset=" & ControlChars.Quote & "us-ascii" & ControlChars.Quote & ControlChars.NewLine, strRtnMessage)
-            SendASCII("Content-Transfer-Encoding: 7bit" & ControlChars.NewLine, strRtnMessage)
-            SendASCII(ControlChars.NewLine & strMessageText & ControlChars.NewLine, strRtnMessage)
+            SendASCII("Content-Type: text/plain; charset=" & ControlChars.Quote & "iso-8859-1" & ControlChars.Quote & ControlChars.NewLine, strRtnMessage)
+            SendASCII("Content-Transfer-Encoding: quoted-printable" & ControlChars.NewLine, strRtnMessage)
+            SendASCII((ControlChars.NewLine & ToQuotedPrintable(strMessageText)).Replace(ControlChars.NewLine & ".", ControlChars.NewLine & "..") & ControlChars.NewLine, strRtnMessage)
         End If
 
         'Html Body
@@ -607,7 +613,7 @@ Public Class NORBEDOR_SendMail
             SendASCII("--49F7F7643D210E98AEB" & ControlChars.NewLine, strRtnMessage)
             SendASCII("Content-Type: text/html; charset=" & ControlChars.Quote & "iso-8859-1" & ControlChars.Quote & ControlChars.NewLine, strRtnMessage)
             SendASCII("Content-Transfer-Encoding: quoted-printable" & ControlChars.NewLine, strRtnMessage)
-            SendASCII(ControlChars.NewLine & strMessageHTML & ControlChars.NewLine, strRtnMessage)
+            SendASCII((ControlChars.NewLine & ToQuotedPrintable(strMessageHTML)).Replace(ControlChars.NewLine & ".", ControlChars.NewLine & "..") & ControlChars.NewLine, strRtnMessage)
         End If
 
         ' The closing delimiter adds "--" after the boundary. The lone "." line then ends DATA,
@@ -620,6 +626,7 @@ Public Class NORBEDOR_SendMail
         If strData = "250" Then
             strRtnMessage = "Message Sent Successfully."
         Else
+            TCPCloseConnection()
             Return False
         End If
         Return True
@@ -713,6 +720,23 @@ Public Class NORBEDOR_SendMail
             bytBuffer(intIndex) = Asc(strStringToEncode.Chars(intIndex))
         Next
         Return Convert.ToBase64String(bytBuffer)
+    End Function
+
+    ''' <summary>
+    ''' The quoted-printable form of a body in iso-8859-1, the charset its part names: "=" and
+    ''' each byte that is not printable ASCII become "=" and two hex digits, while tabs and line
+    ''' breaks stay. A character outside iso-8859-1 becomes "?".
+    ''' </summary>
+    Private Function ToQuotedPrintable(ByVal strStringToEncode As String) As String
+        Dim objStringBuilder As StringBuilder = New StringBuilder
+        For Each bytOneByte As Byte In Encoding.GetEncoding("iso-8859-1").GetBytes(strStringToEncode)
+            If bytOneByte = 61 Or bytOneByte > 126 Or (bytOneByte < 32 And bytOneByte <> 9 And bytOneByte <> 10 And bytOneByte <> 13) Then
+                objStringBuilder.Append("=" & bytOneByte.ToString("X2"))
+            Else
+                objStringBuilder.Append(Chr(bytOneByte))
+            End If
+        Next
+        Return objStringBuilder.ToString
     End Function
 
     ''' <summary>

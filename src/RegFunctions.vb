@@ -665,7 +665,7 @@ Public Class RegFunctions
 
                     ' After creation the key is reopened writable. If creation throws, the
                     ' result is False.
-                    Registry.CurrentUser.CreateSubKey(Me.PrimaryKey)
+                    Registry.CurrentUser.CreateSubKey(Me.PrimaryKey).Close()
 
                     objRegKey = Registry.CurrentUser.OpenSubKey(Me.PrimaryKey, True)
 

@@ -88,10 +88,11 @@ Public Class SiteDelete
             ' The list is bound to this same view, so the list index matches the row position in
             ' the view's current sort order.
             dvSites.Delete(lstbxSelect.SelectedIndex)
-            btnDelete.Enabled = False
             lstbxSelect.Invalidate()
             lstbxSelect.SelectedIndex = -1
             lstbxSelect.SelectedItem = Nothing
+            ' As in the sort handlers, this comes after the selection is cleared, which enables it.
+            btnDelete.Enabled = False
         End If
 
     End Sub

@@ -39,6 +39,7 @@ Partial Public Class SoundDialog
 	End Property
 
 	Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+		MyBase.OnLoad(e)
 		chkbxSndEnabled.Checked = m_bIsSoundEnabled
 		txtbxSoundFileName.Text = m_strSoundFileName
 	End Sub

@@ -24,8 +24,9 @@ Public Class TimerDialog
     End Property
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
         'Supply Interval To Dialog Box
-        Dim intInterval As Integer = CInt((m_intTimerInterval / 1000) / 60)
+        Dim intInterval As Integer = CInt((Interval / 1000) / 60)
         txtbxInterval.Text = intInterval.ToString
     End Sub
 
@@ -38,9 +39,10 @@ Public Class TimerDialog
         ' set in the designer, closes the dialog by itself, so a cancelled close keeps it open.
         If Me.DialogResult = Windows.Forms.DialogResult.OK Then
             If ValidateEntries() = False Then   'Mandatory Entries Are Not Valid
-                ' Cancelling the close keeps the dialog open.
+                ' Cancelling the close keeps the dialog open, showing the interval that
+                ' validation put back, selected so that typing replaces it.
                 e.Cancel = True
-                txtbxInterval.Text = ""
+                txtbxInterval.SelectAll()
                 txtbxInterval.Focus()
             Else    'Entries Are Good
                 'Refresh Values Passed Back To Calling Form
@@ -58,7 +60,7 @@ Public Class TimerDialog
             MessageBox.Show("The Site Check Interval" + ControlChars.CrLf + _
              " Must Be An Integer.", "Interval Error", MessageBoxButtons.OK, _
              MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-            txtbxInterval.Text = ((m_intTimerInterval / 1000) / 60).ToString
+            txtbxInterval.Text = ((Interval / 1000) / 60).ToString
             Return False
         End Try
 
@@ -68,7 +70,7 @@ Public Class TimerDialog
             MessageBox.Show("The Site Check Interval" + ControlChars.CrLf + _
              "Must Be Between" + ControlChars.CrLf + "1 Minute and 24 Hours", "Interval Error", MessageBoxButtons.OK, _
              MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-            txtbxInterval.Text = ((m_intTimerInterval / 1000) / 60).ToString
+            txtbxInterval.Text = ((Interval / 1000) / 60).ToString
             Return False
         End If
 

@@ -44,7 +44,7 @@ Public Class AlertTests
     <Fact>
     Public Sub ErrorLogAppendsALineForEachFailureInTheTypedFormat()
         Dim site As New WebSite
-        Dim win As MainWin = Start("Interval", "300")
+        Dim win As MainWin = Start("Interval", "300", "ErrLogFile", "")
         Dim log As String = Path.Combine(DataPath, "errors")
         Dim choose As Func(Of String, Action(Of Form)) =
             Function(name) Sub(f)
@@ -52,7 +52,12 @@ Public Class AlertTests
                                CType(f, FileDialog).txtbxErrLogFileName.Text = name
                                CType(f, FileDialog).btnOK.PerformClick()
                            End Sub
-        Answer(Sub() win.mnuNotifyFile.PerformClick(), choose(""), Box("No Error Log File"), choose(log & ".csv"))
+        ' With no name stored, turning logging on is refused until a name is given.
+        Answer(Sub() win.mnuNotifyFile.PerformClick(),
+               Sub(f)
+                   CType(f, FileDialog).chkbxErrLogEnabled.Checked = True
+                   CType(f, FileDialog).btnOK.PerformClick()
+               End Sub, Box("No Error Log File"), choose(log & ".csv"))
         Assert.Equal("True", Setting("ErrLogEnabled"))
         Assert.Equal(log, Setting("ErrLogFile"))
         AddSite(win, "Missing", site.Url & "missing")
@@ -92,7 +97,15 @@ Public Class AlertTests
                    CType(f, MailDialog).btnOK.PerformClick()
                End Sub, Box("No Mail Server"),
                fill(""), Box("No User Name"),
-               Sub(f) Press(f, "Test Email"), Box("Email Test Successful"),
+               Sub(f)
+                   CType(f, MailDialog).txtbxPort.Text = ""
+                   Press(f, "Test Email")
+               End Sub, Box("Email Test Failed"),
+               Sub(f)
+                   Assert.True(CType(f, MailDialog).btnOK.Enabled)
+                   CType(f, MailDialog).txtbxPort.Text = server.Port.ToString
+                   Press(f, "Test Email")
+               End Sub, Box("Email Test Successful"),
                fill("ops"))
         Assert.Contains("Subject: Orbis Monitor Mail Test", server.Text)
         Assert.Equal("True", Setting("MailEnabled"))
@@ -118,7 +131,7 @@ Public Class AlertTests
         Dim server As New MailServer
         Dim win As MainWin = Start("Interval", "300", "MailEnabled", "True", "MailServer", "127.0.0.1",
                                    "MailPort", server.Port.ToString, "MailFrom", "monitor@example.com",
-                                   "MailTo", "ops@example.com, Boss <boss@example.com>", "POPPort", "110")
+                                   "MailTo", "ops@example.com, Boss <boss@example.com>")
         AddSite(win, "Missing", site.Url & "missing")
         RunPass(win, 1)
         Dim mail As String = server.Text

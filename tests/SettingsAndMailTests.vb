@@ -91,6 +91,25 @@ Public Class SettingsAndMailTests
     End Sub
 
     <Fact>
+    Public Sub CopiesReachEveryRecipientAndTheBodiesArriveIntact()
+        Dim server As New MailServer
+        Dim mail As NORBEDOR_SendMail = Mailer(server, 0)
+        mail.SendTo = "ops@example.com,,"
+        mail.CC = "Copy <copy@example.com>"
+        mail.BCC = "hidden@example.com"
+        mail.MessageText = "Caf" & ChrW(233) & vbCrLf & "." & vbCrLf & ".dotted"
+        mail.MessageHTML = "<a href=""http://example.com/"">Caf" & ChrW(233) & "</a>"
+        Assert.True(mail.SendEMail())
+        WaitFor(Function() server.Text.EndsWith("QUIT"))
+        Dim data As String = server.Text.Substring(server.Text.IndexOf("DATA"))
+        Assert.Contains("RCPT TO: ops@example.com" & vbLf & "RCPT TO: copy@example.com" & vbLf & "RCPT TO: hidden@example.com" & vbLf & "DATA", server.Text)
+        Assert.Contains("Cc: Copy <copy@example.com>" & vbLf, data)
+        Assert.DoesNotContain("hidden", data)
+        Assert.Contains("Caf=E9" & vbLf & ".." & vbLf & "..dotted" & vbLf, data)
+        Assert.Contains("<a href=3D""http://example.com/"">Caf=E9</a>", data)
+    End Sub
+
+    <Fact>
     Public Sub ARefusedReplyStopsTheSendWithTheServersText()
         Dim server As New MailServer With {.Refuse = "RCPT"}
         Dim reply As String = Nothing

@@ -20,7 +20,6 @@ Public Class AboutForm
 		Dim company As AssemblyCompanyAttribute = CType(AssemblyCompanyAttribute.GetCustomAttribute(Assembly.GetExecutingAssembly, GetType(AssemblyCompanyAttribute)), AssemblyCompanyAttribute)
 		Dim copyright As AssemblyCopyrightAttribute = CType(AssemblyCopyrightAttribute.GetCustomAttribute(Assembly.GetExecutingAssembly, GetType(AssemblyCopyrightAttribute)), AssemblyCopyrightAttribute)
 		Dim description As AssemblyDescriptionAttribute = CType(AssemblyDescriptionAttribute.GetCustomAttribute(Assembly.GetExecutingAssembly, GetType(AssemblyDescriptionAttribute)), AssemblyDescriptionAttribute)
-		Dim version As AssemblyVersionAttribute = CType(AssemblyVersionAttribute.GetCustomAttribute(Assembly.GetExecutingAssembly, GetType(AssemblyVersionAttribute)), AssemblyVersionAttribute)
 
 		lblCompany.Text = company.Company
 		lblCopyright.Text = copyright.Copyright

@@ -31,7 +31,6 @@ Public Class MainWin
     Dim m_strMailPassword As String
     Dim m_strMailPOPServer As String
     Dim m_strMailPOPPort As String
-    Dim m_bMailError As Boolean
     Dim m_intNormalOrigX As Integer
     Dim m_intNormalOrigY As Integer
     Dim m_intNormalWidth As Integer
@@ -489,7 +488,6 @@ Public Class MainWin
     End Sub
     Private Sub mnuNotifySound_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuNotifySound.Click
         Dim MyLocation As Point
-        Dim intCheck As Double = IntervalTimer.Interval
         Dim dlgPlaySound As New SoundDialog
 
         dlgPlaySound.SoundFileName = m_strSoundFile
@@ -506,7 +504,6 @@ Public Class MainWin
 
         m_strSoundFile = dlgPlaySound.SoundFileName
         m_bSoundEnabled = dlgPlaySound.IsSoundEnabled
-        Dim strTempValue As String
         RegFunctions.SetKey("SoundEnabled", m_bSoundEnabled.ToString)
         RegFunctions.SetKey("SoundFile", m_strSoundFile)
         If m_bSoundEnabled = True Then
@@ -746,7 +743,6 @@ Public Class MainWin
                 usedW = vwCliRect - gridW
                 If ts.RowHeadersVisible Then usedW = usedW - ts.RowHeaderWidth
                 usedW = usedW - (SystemInformation.Border3DSize.Width * 2)
-                Dim ab As String = dgResultView.TableStyles(0).ToString
                 ' Rough check for a vertical scroll bar. Example: 20 rows at height 16 gives 320 +
                 ' 40 + 20 = 380, which is under 451, so no scroll bar width is taken off.
                 If ((dvResults.Count * dgResultView.PreferredRowHeight) + 40 + (dvResults.Count + 0)) > dgResultView.Height Then
@@ -763,7 +759,6 @@ Public Class MainWin
             For i = 0 To dgSiteView.Controls.Count - 1
                 dgSiteView.Controls(i).TabStop = False
                 dgSiteView.AllowNavigation = False
-                Dim dgc As DataGridCell = dgSiteView.CurrentCell
             Next
             Dim ts As DataGridTableStyle = dgSiteView.TableStyles.Item(0)
             If Not ts Is Nothing Then
@@ -848,12 +843,10 @@ Public Class MainWin
     Private Sub LoadUserSettings()
         'Local variable definitions
         Dim strOneUpTimerEnable As String
-        Dim strIntervalKey As String
         Dim strIntervalValue As String
         Dim strOpenResultsValue As String
         Dim strSiteSort As String
         Dim strResultSort As String
-        Dim strSaveKey As String
         Dim strSaveValue As String
         Dim strSoundValue As String
         Dim strErrLogEnableValue As String
@@ -1124,7 +1117,6 @@ Public Class MainWin
         LoadData()
         LoadUserSettings()
         InitializeBindings()
-        m_bMailError = False
     End Sub
     Private Sub MainWin_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Bounds are captured only in the Normal state, so a minimized or maximized size or
@@ -1170,14 +1162,11 @@ Public Class MainWin
         ' countdown could start a second pass while this one is still blocked on a request.
         ' IntervalTimerStart at the end restarts both.
         IntervalTimerStop()
-        Dim myControlCollection As Windows.Forms.Control.ControlCollection
-        myControlCollection = dgSiteView.Controls
         Do While I < dvSites.Count
             ' Rows with an empty URL are skipped and get no result row.
             If dvSites.Item(I).Row("SiteURL").ToString <> "" Then
                 Try
                     WUStatusBar.Text = "Checking URL: " & dvSites.Item(I).Row("SiteURL").ToString
-                    Dim myUri As New Uri(dvSites.Item(I).Row("SiteURL").ToString)
                     Dim myHttpWebRequest As HttpWebRequest = CType(WebRequest.Create(dvSites.Item(I).Row("SiteURL").ToString), HttpWebRequest)
                     myHttpWebRequest.UserAgent = "eldalia Monitor - eldalia Data Systems"
                     ' Redirects are not followed, so any status other than 200 reaches the failure
@@ -1336,7 +1325,6 @@ Public Class MainWin
         Dim srStartSec As Integer
         Dim srNextCheckHrs As Integer
         Dim srNextCheckMin As Integer
-        Dim srNextCheckSec As Integer
         ' Ticks once a second (Interval 1000). When the countdown drops below zero, this handler
         ' runs the pass itself, so a pass can start from here as well as from IntervalTimer.
         m_ElapsedSeconds -= 1
@@ -1369,7 +1357,6 @@ Public Class MainWin
         ' The header line ends with a trailing comma while data lines do not. Rows are written in
         ' the view's current sort order. ASCII encoding turns any non-ASCII character into "?".
         ResultsAsString.Append("""Site Name"",""URL"",""Request Time"",""Status"",""Response""," & vbCrLf)
-        Dim I As Integer = 0
         For Each Results In dvResults
             With Results.Row
                 ResultsAsString.Append("""" & _
@@ -1539,7 +1526,6 @@ Public Class MainWin
             "Request Time" & vbTab & _
             "Status" & vbTab & _
             "Response" & vbTab & vbCr & vbLf)
-        Dim I As Integer = 0
         For Each Results In dvResults
             With Results.Row
                 ResultsAsString.Append(.Item("SiteName").ToString & vbTab & _
@@ -1562,7 +1548,6 @@ Public Class MainWin
     End Sub
     Private Sub WriteXML(ByVal LogName As String)
         Dim Results As DataRowView
-        Dim I As Integer = 0
         Dim dsResults As New DataSet
         ' Clone copies only the table structure. Rows are then copied in view order, so the export
         ' follows the on-screen sort.
@@ -1584,7 +1569,7 @@ Public Class MainWin
 
 #Region "Mail Sub Routines"
     Private Sub SendErrMail(ByVal strErrMessage As String, ByVal strAddress As String)
-        Dim strMailReturn As String, strErrMessageTem As String = strAddress
+        Dim strMailReturn As String
         Dim newMailer As New NORBEDOR_SendMail
         Dim MyLocation As Point
         With newMailer
@@ -1654,7 +1639,6 @@ Public Class MainWin
         Dim strKey, strSaveValue As String
         Dim objDataView As DataView
         Dim intColWidth As Integer
-        Dim objCol As DataGridColumnStyle
         ' Save values to registry
         strKey = "OpenResults"
         strSaveValue = mnuViewResults.Checked.ToString

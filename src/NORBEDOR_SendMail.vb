@@ -417,7 +417,6 @@ Public Class NORBEDOR_SendMail
         Dim strMergedTokenEncoded As String
         Dim i As Integer
         Dim intIndex As Integer
-        Dim strDummy As Char
         ' The PLAIN token is MailFrom, a zero byte, Username, a zero byte, Password, and the zero
         ' bytes are the array's default values. With MailFrom of 3, Username of 1 and Password of
         ' 2 characters the array has 8 bytes: 0-2 MailFrom, 3 zero, 4 Username, 5 zero, 6-7

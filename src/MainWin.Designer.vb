@@ -61,7 +61,7 @@ Partial Class MainWin
         Me.Results = New System.Data.DataTable()
         Me.ResultName = New System.Data.DataColumn()
         Me.ReqTime = New System.Data.DataColumn()
-        Me.bStatus = New System.Data.DataColumn()
+        Me.ResultStatus = New System.Data.DataColumn()
         Me.RespCode = New System.Data.DataColumn()
         Me.ResultURL = New System.Data.DataColumn()
         Me.dgResultView = New System.Windows.Forms.DataGrid()
@@ -317,7 +317,7 @@ Partial Class MainWin
         '
         'Results
         '
-        Me.Results.Columns.AddRange(New System.Data.DataColumn() {Me.ResultName, Me.ReqTime, Me.bStatus, Me.RespCode, Me.ResultURL})
+        Me.Results.Columns.AddRange(New System.Data.DataColumn() {Me.ResultName, Me.ReqTime, Me.ResultStatus, Me.RespCode, Me.ResultURL})
         Me.Results.TableName = "Results"
         '
         'ResultName
@@ -333,11 +333,11 @@ Partial Class MainWin
         Me.ReqTime.ColumnName = "ReqTime"
         Me.ReqTime.DataType = GetType(Date)
         '
-        'bStatus
+        'ResultStatus
         '
-        Me.bStatus.AllowDBNull = False
-        Me.bStatus.Caption = "Status"
-        Me.bStatus.ColumnName = "Status"
+        Me.ResultStatus.AllowDBNull = False
+        Me.ResultStatus.Caption = "Status"
+        Me.ResultStatus.ColumnName = "Status"
         '
         'RespCode
         '
@@ -430,7 +430,7 @@ Partial Class MainWin
     Friend WithEvents WUStatusBar As System.Windows.Forms.StatusBar
     Friend WithEvents dgSiteView As System.Windows.Forms.DataGrid
     Friend WithEvents RespCode As System.Data.DataColumn
-    Friend WithEvents bStatus As System.Data.DataColumn
+    Friend WithEvents ResultStatus As System.Data.DataColumn
     Friend WithEvents ReqTime As System.Data.DataColumn
     Friend WithEvents WUMainMenu As System.Windows.Forms.MainMenu
     Friend WithEvents mnuNotify As System.Windows.Forms.MenuItem

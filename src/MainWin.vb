@@ -110,13 +110,13 @@ Public Class MainWin
     End Sub
 
     Private Sub mnuEditClearResults_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditClearResults.Click
-        Dim HasResults As DialogResult
+        Dim Confirmation As DialogResult
 
-        HasResults = MessageBox.Show(Me, "You Are About To Permanently" & vbCrLf & _
+        Confirmation = MessageBox.Show(Me, "You Are About To Permanently" & vbCrLf & _
             "Delete All Results" & vbCrLf & "Are You Sure?", "Delete Confirmation", _
             MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
 
-        If HasResults = DialogResult.Yes Then
+        If Confirmation = DialogResult.Yes Then
             dsWUData.Tables(1).Clear()
             ' Clear empties the shared table, but the grid was bound to the old view. A new view
             ' with the old view's sort is created and the grid is rebound to it.
@@ -142,7 +142,7 @@ Public Class MainWin
 
     Private Sub mnuEditTimer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditTimer.Click
         Dim MyLocation As Point
-        Dim intCheck As Double = IntervalTimer.Interval
+        Dim dblOldInterval As Double = IntervalTimer.Interval
         Dim dlgWUTimer As New TimerDialog
         dlgWUTimer.Interval = IntervalTimer.Interval
         dlgWUTimer.Owner = Me
@@ -155,7 +155,7 @@ Public Class MainWin
         ' When monitoring is paused, only the interval changes and the timers stay stopped. When
         ' it is running, a restart is needed so the countdown picks up the new length. The
         ' registry is written even if the interval did not change.
-        If intCheck <> dlgWUTimer.Interval Then
+        If dblOldInterval <> dlgWUTimer.Interval Then
             If mnuMonitorPause.Checked Then
                 IntervalTimer.Interval = dlgWUTimer.Interval
             Else
@@ -842,7 +842,7 @@ Public Class MainWin
     End Sub
     Private Sub LoadUserSettings()
         'Local variable definitions
-        Dim strOneUpTimerEnable As String
+        Dim strTimerEnabledValue As String
         Dim strIntervalValue As String
         Dim strOpenResultsValue As String
         Dim strSiteSort As String
@@ -858,7 +858,7 @@ Public Class MainWin
         Dim strMailFromValue As String
         Dim strMailPortValue As String
         Dim strMailTimeoutValue As String
-        Dim intMailAuthTypeValue As Integer
+        Dim strMailAuthTypeValue As String
         Dim strMailUserValue As String
         Dim strMailPwdValue As String
         Dim strPOPServerValue As String
@@ -936,11 +936,11 @@ Public Class MainWin
         ' It must be set before the Start or Pause call below, because starting sets the countdown
         ' from it.
         IntervalTimer.Interval = CDbl(strIntervalValue)
-        If Not RegFunctions.GetKey("TimerEnabled", strOneUpTimerEnable) Then
-            strOneUpTimerEnable = "False"
-            RegFunctions.SetKey("TimerEnabled", strOneUpTimerEnable)
+        If Not RegFunctions.GetKey("TimerEnabled", strTimerEnabledValue) Then
+            strTimerEnabledValue = "False"
+            RegFunctions.SetKey("TimerEnabled", strTimerEnabledValue)
         End If
-        If strOneUpTimerEnable = "True" Then
+        If strTimerEnabledValue = "True" Then
             ' The designer creates IntervalTimer already enabled. One of these two calls always
             ' runs, so the stored state decides whether the timer keeps running.
             mnuMonitorStart_Click(Nothing, Nothing)
@@ -1029,14 +1029,14 @@ Public Class MainWin
         End If
         m_strMailTimeout = strMailTimeoutValue
 
-        strMailTimeoutValue = "0"
-        If Not RegFunctions.GetKey("MailAuthType", strMailTimeoutValue) Then
-            strMailTimeoutValue = "0"
-            RegFunctions.SetKey("MailAuthType", strMailTimeoutValue)
+        strMailAuthTypeValue = "0"
+        If Not RegFunctions.GetKey("MailAuthType", strMailAuthTypeValue) Then
+            strMailAuthTypeValue = "0"
+            RegFunctions.SetKey("MailAuthType", strMailAuthTypeValue)
         End If
         ' A non-numeric stored authorization type falls back to 0 instead of failing the load.
         Try
-            m_intMailAuthorizationType = CInt(strMailTimeoutValue)
+            m_intMailAuthorizationType = CInt(strMailAuthTypeValue)
         Catch
             m_intMailAuthorizationType = 0
         End Try
@@ -1480,15 +1480,15 @@ Public Class MainWin
 
 
         ' Row classes alternate, starting with the even class for the first data row.
-        Dim I As Boolean = True
+        Dim bEvenRow As Boolean = True
         For Each Results In dvResults
             With Results.Row
-                If I Then
+                If bEvenRow Then
                     ResultsAsString.Append(vbTab & vbTab & vbTab & vbTab & "<tr class='NORBEDOREvenRow' valign='top'>" & vbCrLf)
-                    I = False
+                    bEvenRow = False
                 Else
                     ResultsAsString.Append(vbTab & vbTab & vbTab & vbTab & "<tr class='NORBEDOROddRow' valign='top'>" & vbCrLf)
-                    I = True
+                    bEvenRow = True
                 End If
                 ResultsAsString.Append(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>" & _
                     .Item("SiteName").ToString & "</TD>" & vbCrLf & _

@@ -413,7 +413,7 @@ Public Class NORBEDOR_SendMail
         If Not TCPOpenConnection(strRtnMessage) Then Return False
 
         Dim strData As String
-        Dim strMergedToken() As Byte
+        Dim bytMergedToken() As Byte
         Dim strMergedTokenEncoded As String
         Dim i As Integer
         Dim intIndex As Integer
@@ -421,22 +421,22 @@ Public Class NORBEDOR_SendMail
         ' bytes are the array's default values. With MailFrom of 3, Username of 1 and Password of
         ' 2 characters the array has 8 bytes: 0-2 MailFrom, 3 zero, 4 Username, 5 zero, 6-7
         ' Password.
-        ReDim strMergedToken(strMailFrom.Length + strUsername.Length + strPassword.Length + 2 - 1)
+        ReDim bytMergedToken(strMailFrom.Length + strUsername.Length + strPassword.Length + 2 - 1)
 
         For i = 0 To (strMailFrom.Length - 1)
-            strMergedToken(i) = Asc(strMailFrom.Chars(i))
+            bytMergedToken(i) = Asc(strMailFrom.Chars(i))
         Next
         ' After a For loop i is one past its last value, here MailFrom.Length, so adding 1 skips
         ' the zero byte at that index.
         intIndex = i + 1
         For i = 0 To (strUsername.Length - 1)
-            strMergedToken(i + intIndex) = Asc(strUsername.Chars(i))
+            bytMergedToken(i + intIndex) = Asc(strUsername.Chars(i))
         Next
         intIndex = intIndex + i + 1
         For i = 0 To (strPassword.Length - 1)
-            strMergedToken(i + intIndex) = Asc(strPassword.Chars(i))
+            bytMergedToken(i + intIndex) = Asc(strPassword.Chars(i))
         Next
-        strMergedTokenEncoded = Convert.ToBase64String(strMergedToken)
+        strMergedTokenEncoded = Convert.ToBase64String(bytMergedToken)
 
         Try
             SendASCII("EHLO " & strServer & ControlChars.NewLine, strRtnMessage)

@@ -263,8 +263,8 @@ Public Class RegFunctions
             Dim objRegKey As Microsoft.Win32.RegistryKey
             Dim stmReader As System.IO.StreamReader
             Dim stmCryptoStream As System.Security.Cryptography.CryptoStream
+            Dim baIV() As Byte
             Dim baKey() As Byte
-            Dim baKeyIV() As Byte
             Dim baData(-1) As Byte
             Dim msMemory As MemoryStream
             Dim bwWriter As BinaryWriter
@@ -328,25 +328,23 @@ Public Class RegFunctions
 
             End Try
 
-            ' This array fills the IV position of CreateDecryptor. It must stay identical to
-            ' the array used when the value was written. Its 16 bytes match the default
-            ' 128-bit block size.
-            baKey = New Byte() {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
+            ' The IV must stay identical to the one used when the value was written. Its 16
+            ' bytes match the default 128-bit block size.
+            baIV = New Byte() {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
 
             'Read the crypto key used to decrypt the vaule.  Stored under the same value name with a "_" prefix
             Try
 
                 ' KeyName is ByRef, so this prefix also reaches the caller.
                 KeyName = "_" & KeyName
-                baKeyIV = CType(objRegKey.GetValue(KeyName), Byte())
+                baKey = CType(objRegKey.GetValue(KeyName), Byte())
 
                 Dim objRM As New RijndaelManaged
 
 
-                ' CreateDecryptor takes (key, IV), so the stored random value is the key. A
-                ' missing "_" value leaves baKeyIV as Nothing, and this throws, which returns
+                ' A missing "_" value leaves baKey as Nothing, and this throws, which returns
                 ' False.
-                stmCryptoStream = New CryptoStream(msMemory, objRM.CreateDecryptor(baKeyIV, baKey), CryptoStreamMode.Read)
+                stmCryptoStream = New CryptoStream(msMemory, objRM.CreateDecryptor(baKey, baIV), CryptoStreamMode.Read)
 
             Catch Ex As Exception
 
@@ -457,8 +455,8 @@ Public Class RegFunctions
             Dim objRegKey As Microsoft.Win32.RegistryKey
             Dim stmReader As System.IO.BinaryReader
             Dim stmCryptoStream As System.Security.Cryptography.CryptoStream
+            Dim bIV() As Byte
             Dim bKey() As Byte
-            Dim bKeyIV() As Byte
             Dim bData(-1) As Byte
             Dim MyMemory As MemoryStream
             Dim Writer As BinaryWriter
@@ -518,17 +516,17 @@ Public Class RegFunctions
 
             End Try
 
-            bKey = New Byte() {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
+            bIV = New Byte() {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
 
             'Read the crypto key used to decrypt the vaule.  Stored under the same value name with a "_" prefix
             Try
 
                 KeyName = "_" & KeyName
-                bKeyIV = CType(objRegKey.GetValue(KeyName), Byte())
+                bKey = CType(objRegKey.GetValue(KeyName), Byte())
 
                 Dim objRM As New RijndaelManaged
 
-                stmCryptoStream = New CryptoStream(MyMemory, objRM.CreateDecryptor(bKeyIV, bKey), CryptoStreamMode.Read)
+                stmCryptoStream = New CryptoStream(MyMemory, objRM.CreateDecryptor(bKey, bIV), CryptoStreamMode.Read)
 
             Catch Ex As Exception
 
@@ -739,8 +737,8 @@ Public Class RegFunctions
             Dim stmCryptoStream As System.Security.Cryptography.CryptoStream
             Dim objRegKey As Microsoft.Win32.RegistryKey
             Dim stmWriter As System.IO.StreamWriter
+            Dim bIV() As Byte
             Dim bKey() As Byte
-            Dim bKeyIV() As Byte
             Dim bValue() As Byte
             Dim bData() As Byte
             Dim lngCount As Integer = 0
@@ -777,17 +775,16 @@ Public Class RegFunctions
 
             End Try
 
-            bKey = New Byte() {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
+            bIV = New Byte() {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
             Try
 
                 Dim objRM As New RijndaelManaged
 
                 ' A new RijndaelManaged generates a random 32-byte key by default. Each write
                 ' therefore produces a new key, and different ciphertext for the same text.
-                bKeyIV = objRM.Key
-                ' CreateEncryptor takes (key, IV): the random value is the key and the fixed
-                ' array is the IV. This is the same order the readers use.
-                Dim objICE As ICryptoTransform = objRM.CreateEncryptor(bKeyIV, bKey)
+                bKey = objRM.Key
+                ' The readers decrypt with the same fixed IV.
+                Dim objICE As ICryptoTransform = objRM.CreateEncryptor(bKey, bIV)
                 ' In Read mode the CryptoStream encrypts as bytes are pulled from MyMemory.
                 ' Reading it to the end yields the full ciphertext, including the final padded
                 ' block.
@@ -874,7 +871,7 @@ Public Class RegFunctions
 
             End Try
 
-            ' The streams are closed before the registry write because bData and bKeyIV are
+            ' The streams are closed before the registry write because bData and bKey are
             ' already complete in memory.
             Reader.Close()
             Reader = Nothing
@@ -897,7 +894,7 @@ Public Class RegFunctions
 
                 'Set the crypto key used to decrypt the vaule.  Stored under the same value name with a "_" prefix
                 KeyName = "_" & KeyName
-                objRegKey.SetValue(KeyName, bKeyIV)
+                objRegKey.SetValue(KeyName, bKey)
 
             Catch Ex As Exception
 
@@ -927,8 +924,8 @@ Public Class RegFunctions
 
             Dim stmCryptoStream As System.Security.Cryptography.CryptoStream
             Dim objRegKey As Microsoft.Win32.RegistryKey
+            Dim bIV() As Byte
             Dim bKey() As Byte
-            Dim bKeyIV() As Byte
             Dim bValue() As Byte
             Dim bData() As Byte
             Dim lngCount As Integer = 0
@@ -967,7 +964,7 @@ Public Class RegFunctions
             End Try
 
 
-            bKey = New Byte() {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
+            bIV = New Byte() {&H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0, &H0}
 
 
             Try
@@ -976,8 +973,8 @@ Public Class RegFunctions
 
                 ' Each call makes a new random key, so the stored "_" value has to be replaced
                 ' along with the ciphertext.
-                bKeyIV = objRM.Key
-                Dim objICE As ICryptoTransform = objRM.CreateEncryptor(bKeyIV, bKey)
+                bKey = objRM.Key
+                Dim objICE As ICryptoTransform = objRM.CreateEncryptor(bKey, bIV)
                 stmCryptoStream = New CryptoStream(MyMemory, objICE, CryptoStreamMode.Read)
 
             Catch Ex As Exception
@@ -1076,7 +1073,7 @@ Public Class RegFunctions
                 objRegKey = Registry.CurrentUser.OpenSubKey(Me.PrimaryKey, True)
                 objRegKey.SetValue(KeyName, bData)
                 KeyName = "_" & KeyName
-                objRegKey.SetValue(KeyName, bKeyIV)
+                objRegKey.SetValue(KeyName, bKey)
 
             Catch Ex As Exception
 

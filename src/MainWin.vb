@@ -745,7 +745,7 @@ Public Class MainWin
                 usedW = usedW - (SystemInformation.Border3DSize.Width * 2)
                 ' Rough check for a vertical scroll bar. Example: 20 rows at height 16 gives 320 +
                 ' 40 + 20 = 380, which is under 451, so no scroll bar width is taken off.
-                If ((dvResults.Count * dgResultView.PreferredRowHeight) + 40 + (dvResults.Count + 0)) > dgResultView.Height Then
+                If ((dvResults.Count * dgResultView.PreferredRowHeight) + 40 + dvResults.Count) > dgResultView.Height Then
                     usedW = usedW - SystemInformation.VerticalScrollBarWidth
                 End If
 
@@ -769,7 +769,7 @@ Public Class MainWin
                 usedW = vwCliRect - gridW
                 If ts.RowHeadersVisible Then usedW = usedW - ts.RowHeaderWidth
                 usedW = usedW - (SystemInformation.Border3DSize.Width * 2)
-                If ((dvSites.Count * dgSiteView.PreferredRowHeight) + 40 + (dvSites.Count + 0)) > dgSiteView.Height Then
+                If ((dvSites.Count * dgSiteView.PreferredRowHeight) + 40 + dvSites.Count) > dgSiteView.Height Then
                     usedW = usedW - SystemInformation.VerticalScrollBarWidth
                 End If
 
@@ -1223,7 +1223,7 @@ Public Class MainWin
                     Else
                         Results2.Item("Status") = myWebExcp.Status
                     End If
-                    Results2.Item("Response") = myWebExcp.Message.ToString
+                    Results2.Item("Response") = myWebExcp.Message
                     Results2.EndEdit()
 
                     dvSites.Item(I).Row("LastStatus") = "Failure"
@@ -1234,7 +1234,7 @@ Public Class MainWin
                     If m_bErrLogEnabled = True And Not m_strErrLogFile = "" Then WriteError(Results2)
                     If m_bMailEnabled = True Then
                         WUStatusBar.Text = "Status: Sending Alert Email"
-                        SendErrMail(myWebExcp.Message.ToString, dvSites.Item(I).Row("SiteName").ToString)
+                        SendErrMail(myWebExcp.Message, dvSites.Item(I).Row("SiteName").ToString)
                         WUStatusBar.Text = "Status: "
                     End If
                     SysTrayIcon.Icon = m_ErrIcon

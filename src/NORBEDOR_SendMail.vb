@@ -654,10 +654,8 @@ Public Class NORBEDOR_SendMail
 
     'Send Data to Server
     Private Function SendASCII(ByVal strData As String, ByRef strRtnMessage As String) As Boolean
-        ' Encoding.ASCII turns every character above 127 into "?". The size given in Dim is
-        ' replaced by the array from GetBytes.
-        Dim bytBuffer(strData.Length) As Byte
-        bytBuffer = Encoding.ASCII.GetBytes(strData)
+        ' Encoding.ASCII turns every character above 127 into "?".
+        Dim bytBuffer() As Byte = Encoding.ASCII.GetBytes(strData)
         Try
             ' Callers ignore this result, so a failed write shows up as a wrong or missing reply
             ' at the next ReceiveData.
@@ -673,8 +671,7 @@ Public Class NORBEDOR_SendMail
     End Function
 
     Private Function SendUTF8(ByVal strData As String, ByRef strRtnMessage As String) As Boolean
-        Dim bytBuffer(strData.Length) As Byte
-        bytBuffer = Encoding.UTF8.GetBytes(strData)
+        Dim bytBuffer() As Byte = Encoding.UTF8.GetBytes(strData)
         Try
             objNetworkStream.Write(bytBuffer, 0, bytBuffer.Length)
         Catch objException As Exception

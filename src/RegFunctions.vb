@@ -391,7 +391,7 @@ Public Class RegFunctions
 
                 ' A padding check failure, as from a key that does not match the ciphertext,
                 ' throws here and gives False.
-                Data = CType(stmReader.ReadToEnd, String)
+                Data = stmReader.ReadToEnd
 
             Catch Ex As Exception
 

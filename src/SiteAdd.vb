@@ -67,14 +67,14 @@ Public Class SiteAdd
             ' dialog still closes.
             xRow.EndEdit()
         Catch Ex As Exception
-            MessageBox.Show("An error has occurred while attempting to add this site." & Ex.Message.ToString & vbCrLf & vbCrLf & "Please verify the information and try again.", "Error Adding Site.", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("An error has occurred while attempting to add this site." & Ex.Message & vbCrLf & vbCrLf & "Please verify the information and try again.", "Error Adding Site.", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End Try
     End Sub
 
     Private Sub SiteAdd_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' DialogResult 1 is OK, which btnOK sets, so clicking OK lands here; cancelling the close
-        ' keeps the dialog open after a failed check.
-        If Me.DialogResult = 1 Then 'gotot his point so vlaidate and write the data
+        ' btnOK sets DialogResult to OK, so clicking OK lands here; cancelling the close keeps the
+        ' dialog open after a failed check.
+        If Me.DialogResult = DialogResult.OK Then
             If SiteValidate() = True Then
                 AddData()
             Else

@@ -225,11 +225,7 @@ Public Class MainWin
                     strLogName = Strings.Left(strLogName, strLogName.Length - 4)
                 End If
                 RegFunctions.SetKey("AutoLogName", strLogName)
-                With dlgSaveFile
-                    intLogExt = .FilterIndex
-                    RegFunctions.SetKey("AutoLogExt", intLogExt)
-                    .FilterIndex = intLogExt
-                End With
+                RegFunctions.SetKey("AutoLogExt", dlgSaveFile.FilterIndex)
                 mnuFileAutoSave.Checked = True
                 m_bAutoSaveEnabled = True
                 Exit While
@@ -300,11 +296,7 @@ Public Class MainWin
                     WriteXML(strLogName)
             End Select
             RegFunctions.SetKey("LogName", strLogName)
-            With dlgSaveFile
-                intLogExt = .FilterIndex
-                RegFunctions.SetKey("LogExt", intLogExt)
-                .FilterIndex = intLogExt
-            End With
+            RegFunctions.SetKey("LogExt", dlgSaveFile.FilterIndex)
             Exit While
         End While
     End Sub
@@ -372,8 +364,6 @@ Public Class MainWin
     Private Sub mnuNotifyEmail_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuNotifyEmail.Click
         Dim dlgMailOptions As New MailDialog
         Dim MyLocation As Point
-        Dim strTempValue As String
-        Dim strRegKey As String
         With dlgMailOptions
             .MailEnabled = m_bMailEnabled
             .MailServer = m_strMailServer
@@ -409,30 +399,17 @@ Public Class MainWin
         m_strMailPOPServer = Trim(dlgMailOptions.POPServer)
         m_strMailPOPPort = Trim(dlgMailOptions.POPPort)
 
-        strRegKey = "MailEnabled"
-        strTempValue = m_bMailEnabled.ToString
-        RegFunctions.SetKey(strRegKey, strTempValue)
-        strRegKey = "MailServer"
-        RegFunctions.SetKey(strRegKey, m_strMailServer)
-        strRegKey = "MailTo"
-        RegFunctions.SetKey(strRegKey, m_strMailTo)
-        strRegKey = "MailFrom"
-        RegFunctions.SetKey(strRegKey, m_strMailFrom)
-        strRegKey = "MailPort"
-        RegFunctions.SetKey(strRegKey, m_strMailPort)
-        strRegKey = "MailTimeout"
-        RegFunctions.SetKey(strRegKey, m_strMailTimeout)
-        strRegKey = "MailAuthType"
-        strTempValue = m_intMailAuthorizationType.ToString
-        RegFunctions.SetKey(strRegKey, strTempValue)
-        strRegKey = "MailUser"
-        RegFunctions.SetKey(strRegKey, m_strMailUserName, True)
-        strRegKey = "MailPwd"
-        RegFunctions.SetKey(strRegKey, m_strMailPassword, True)
-        strRegKey = "POPServer"
-        RegFunctions.SetKey(strRegKey, m_strMailPOPServer)
-        strRegKey = "POPPort"
-        RegFunctions.SetKey(strRegKey, m_strMailPOPPort)
+        RegFunctions.SetKey("MailEnabled", m_bMailEnabled.ToString)
+        RegFunctions.SetKey("MailServer", m_strMailServer)
+        RegFunctions.SetKey("MailTo", m_strMailTo)
+        RegFunctions.SetKey("MailFrom", m_strMailFrom)
+        RegFunctions.SetKey("MailPort", m_strMailPort)
+        RegFunctions.SetKey("MailTimeout", m_strMailTimeout)
+        RegFunctions.SetKey("MailAuthType", m_intMailAuthorizationType.ToString)
+        RegFunctions.SetKey("MailUser", m_strMailUserName, True)
+        RegFunctions.SetKey("MailPwd", m_strMailPassword, True)
+        RegFunctions.SetKey("POPServer", m_strMailPOPServer)
+        RegFunctions.SetKey("POPPort", m_strMailPOPPort)
 
         If m_bMailEnabled = True Then
             mnuNotifyEmail.Checked = True
@@ -471,14 +448,9 @@ Public Class MainWin
             m_intErrLogExt = dlgErrLog.ErrLogExt
         End If
         m_bErrLogEnabled = dlgErrLog.IsErrFileEnabled
-        Dim strRegKey As String, strTempValue As String
-        strRegKey = "ErrLogEnabled"
-        strTempValue = m_bErrLogEnabled.ToString
-        RegFunctions.SetKey(strRegKey, strTempValue)
-        strRegKey = "ErrLogFile"
-        RegFunctions.SetKey(strRegKey, m_strErrLogFile)
-        strRegKey = "ErrLogExt"
-        RegFunctions.SetKey(strRegKey, m_intErrLogExt)
+        RegFunctions.SetKey("ErrLogEnabled", m_bErrLogEnabled.ToString)
+        RegFunctions.SetKey("ErrLogFile", m_strErrLogFile)
+        RegFunctions.SetKey("ErrLogExt", m_intErrLogExt)
         If m_bErrLogEnabled = True Then
             mnuNotifyFile.Checked = True
         Else
@@ -1636,79 +1608,23 @@ Public Class MainWin
     ''' the widths of every column except the last in each grid, which Layout recomputes.
     ''' </summary>
     Private Sub SaveUserSettings()
-        Dim strKey, strSaveValue As String
-        Dim objDataView As DataView
-        Dim intColWidth As Integer
         ' Save values to registry
-        strKey = "OpenResults"
-        strSaveValue = mnuViewResults.Checked.ToString
-        RegFunctions.SetKey(strKey, strSaveValue)
-        strKey = "SiteSort"
-        objDataView = dvSites
-        strSaveValue = objDataView.Sort
-        RegFunctions.SetKey(strKey, strSaveValue)
-        objDataView.Sort = strSaveValue
-        strKey = "ResultSort"
-        objDataView = dvResults
-        strSaveValue = objDataView.Sort
-        RegFunctions.SetKey(strKey, strSaveValue)
-        objDataView.Sort = strSaveValue
-        strKey = "TimerEnabled"
-        strSaveValue = mnuMonitorStart.Checked.ToString
-        RegFunctions.SetKey(strKey, strSaveValue)
-        strKey = "AutoSave"
-        strSaveValue = m_bAutoSaveEnabled.ToString
-        RegFunctions.SetKey(strKey, strSaveValue)
-        strKey = "WindowOrigX"
-        RegFunctions.SetKey(strKey, m_intNormalOrigX)
-        strKey = "WindowOrigY"
-        RegFunctions.SetKey(strKey, m_intNormalOrigY)
-        strKey = "WindowHeight"
-        RegFunctions.SetKey(strKey, m_intNormalHeight)
-        strKey = "WindowWidth"
-        RegFunctions.SetKey(strKey, m_intNormalWidth)
-        strKey = "SitesCol0Width"
-        With dgSiteView.TableStyles.Item(0).GridColumnStyles.Item(0)
-            intColWidth = .Width
-            RegFunctions.SetKey(strKey, intColWidth)
-            .Width = intColWidth
-        End With
-        strKey = "SitesCol1Width"
-        With dgSiteView.TableStyles.Item(0).GridColumnStyles.Item(1)
-            intColWidth = .Width
-            RegFunctions.SetKey(strKey, intColWidth)
-            .Width = intColWidth
-        End With
-        strKey = "SitesCol2Width"
-        With dgSiteView.TableStyles.Item(0).GridColumnStyles.Item(2)
-            intColWidth = .Width
-            RegFunctions.SetKey(strKey, intColWidth)
-            .Width = intColWidth
-        End With
-        strKey = "ResultsCol0Width"
-        With dgResultView.TableStyles.Item(0).GridColumnStyles.Item(0)
-            intColWidth = .Width
-            RegFunctions.SetKey(strKey, intColWidth)
-            .Width = intColWidth
-        End With
-        strKey = "ResultsCol1Width"
-        With dgResultView.TableStyles.Item(0).GridColumnStyles.Item(1)
-            intColWidth = .Width
-            RegFunctions.SetKey(strKey, intColWidth)
-            .Width = intColWidth
-        End With
-        strKey = "ResultsCol2Width"
-        With dgResultView.TableStyles.Item(0).GridColumnStyles.Item(2)
-            intColWidth = .Width
-            RegFunctions.SetKey(strKey, intColWidth)
-            .Width = intColWidth
-        End With
-        strKey = "ResultsCol3Width"
-        With dgResultView.TableStyles.Item(0).GridColumnStyles.Item(3)
-            intColWidth = .Width
-            RegFunctions.SetKey(strKey, intColWidth)
-            .Width = intColWidth
-        End With
+        RegFunctions.SetKey("OpenResults", mnuViewResults.Checked.ToString)
+        RegFunctions.SetKey("SiteSort", dvSites.Sort)
+        RegFunctions.SetKey("ResultSort", dvResults.Sort)
+        RegFunctions.SetKey("TimerEnabled", mnuMonitorStart.Checked.ToString)
+        RegFunctions.SetKey("AutoSave", m_bAutoSaveEnabled.ToString)
+        RegFunctions.SetKey("WindowOrigX", m_intNormalOrigX)
+        RegFunctions.SetKey("WindowOrigY", m_intNormalOrigY)
+        RegFunctions.SetKey("WindowHeight", m_intNormalHeight)
+        RegFunctions.SetKey("WindowWidth", m_intNormalWidth)
+        RegFunctions.SetKey("SitesCol0Width", dgSiteView.TableStyles.Item(0).GridColumnStyles.Item(0).Width)
+        RegFunctions.SetKey("SitesCol1Width", dgSiteView.TableStyles.Item(0).GridColumnStyles.Item(1).Width)
+        RegFunctions.SetKey("SitesCol2Width", dgSiteView.TableStyles.Item(0).GridColumnStyles.Item(2).Width)
+        RegFunctions.SetKey("ResultsCol0Width", dgResultView.TableStyles.Item(0).GridColumnStyles.Item(0).Width)
+        RegFunctions.SetKey("ResultsCol1Width", dgResultView.TableStyles.Item(0).GridColumnStyles.Item(1).Width)
+        RegFunctions.SetKey("ResultsCol2Width", dgResultView.TableStyles.Item(0).GridColumnStyles.Item(2).Width)
+        RegFunctions.SetKey("ResultsCol3Width", dgResultView.TableStyles.Item(0).GridColumnStyles.Item(3).Width)
     End Sub
 #End Region
 

@@ -8,18 +8,18 @@ Public Class TimerDialog
 
     End Sub
 
-    Private m_intTimerInterval As Double
+    Private m_dblTimerInterval As Double
 
     Public Property Interval() As Double
         Get
             ' Zero means never set; 600000 ms is ten minutes.
-            If m_intTimerInterval = 0 Then
-                m_intTimerInterval = 600000
+            If m_dblTimerInterval = 0 Then
+                m_dblTimerInterval = 600000
             End If
-            Return m_intTimerInterval
+            Return m_dblTimerInterval
         End Get
         Set(ByVal Value As Double)
-            m_intTimerInterval = Value
+            m_dblTimerInterval = Value
         End Set
     End Property
 

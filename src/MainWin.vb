@@ -91,6 +91,7 @@ Public Class MainWin
         If dlgSiteAdd.ShowDialog(Me) = DialogResult.OK Then
             dgSiteView.Invalidate()
         End If
+        dlgSiteAdd.Dispose()
     End Sub
 
     Private Sub mnuEditClearErrors_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditClearErrors.Click
@@ -137,6 +138,7 @@ Public Class MainWin
         If dlgSiteDel.ShowDialog(Me) = DialogResult.OK Then
             dgSiteView.Invalidate()
         End If
+        dlgSiteDel.Dispose()
 
     End Sub
 
